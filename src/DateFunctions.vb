@@ -69,7 +69,7 @@ Module DateFunctions
         On Error Resume Next
         Dim Di As String
 
-        Di = CStr(Day(Fecha))
+        Di = CStr(DateAndTime.Day(Fecha))
         ' Pads to two digits, e.g. 5 becomes "05". The result is text, so callers comparing parts
         ' compare strings.
         If Len(Di) = 1 Then Di = "0" & Di

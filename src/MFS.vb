@@ -2383,6 +2383,41 @@ Module MFS
     Private Const TitleEncript As String = "MFSFileDataEncripted"
 
     ''' <summary>
+    ''' Longitud Fija de los Campos de Contraseña y Extensión de un Archivo cdp
+    ''' </summary>
+    Private Function LenSecureString() As Integer
+        Return 256
+    End Function
+
+    ''' <summary>
+    ''' Escribe una Cadena Corta (Contraseña o Extensión) en Hexadecimal, Rellena con Ceros Hasta LenSecureString
+    ''' </summary>
+    Private Function WriteSecureString(ByVal TextString As String) As String
+        Return Left(TextToHexText(TextString) & StrDup(LenSecureString(), "0"), LenSecureString())
+    End Function
+
+    ''' <summary>
+    ''' Lee una Cadena Escrita por WriteSecureString
+    ''' </summary>
+    Private Function ReadSecureString(ByVal SecureString As String) As String
+        Return HexTextToText(SecureString).TrimEnd(Chr(0))
+    End Function
+
+    ''' <summary>
+    ''' Codifica los Datos de un Archivo cdp
+    ''' </summary>
+    Private Function CodifyString(ByVal TextString As String) As String
+        Return TextToHexText(TextString)
+    End Function
+
+    ''' <summary>
+    ''' Decodifica los Datos de un Archivo cdp
+    ''' </summary>
+    Private Function DeCodifyString(ByVal CodifiedString As String) As String
+        Return HexTextToText(CodifiedString)
+    End Function
+
+    ''' <summary>
     ''' Cadenas Estándar
     ''' </summary>
     Private Const Cero As Integer = 0
