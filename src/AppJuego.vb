@@ -448,6 +448,7 @@ Public Class AppJuego
                         ' next frame's Mover and Eliminar calls drop it.
                         Disparos(index).y = 0 - Disparos(index).Alto
                         DisparosEnemigos(indexEnemigo).y = ZonaJuego.Height + DisparosEnemigos(indexEnemigo).Alto
+                        SonidoColisionCuetes.Ctlcontrols.play()
                     End If
                     indexEnemigo = indexEnemigo + 1
                 Next
@@ -463,6 +464,7 @@ Public Class AppJuego
                         ' it.
                         Enemigos(indexEnemigo).Estado = "hit"
                         Disparos(index).y = 0 - Disparos(index).Alto
+                        SonidoColision.Ctlcontrols.play()
                     End If
                     indexEnemigo = indexEnemigo + 1
                 Next
@@ -602,9 +604,11 @@ Public Class AppJuego
         For Each Enemigo As ObjetoEnemigo In Enemigos
             ' Every element is checked, hit enemies and the spare included. The bottom row starts
             ' at y = 80, passes 600 after 15 moves, so the game ends on the 16th tick, 160 s in.
-            ' This path changes the state without stopping the music or playing a sound.
+            ' As in VerificaContacto, the music stops and the end sound plays.
             If Enemigo.y > ZonaJuego.Height Then
                 Juego.Estado = "gameover"
+                SonidoMusicaJuego.Ctlcontrols.stop()
+                SonidoFinJuego.Ctlcontrols.play()
                 Exit For
             End If
             Enemigos(Indice).y = Enemigo.y + 35
