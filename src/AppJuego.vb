@@ -448,7 +448,9 @@ Public Class AppJuego
                         ' next frame's Mover and Eliminar calls drop it.
                         Disparos(index).y = 0 - Disparos(index).Alto
                         DisparosEnemigos(indexEnemigo).y = ZonaJuego.Height + DisparosEnemigos(indexEnemigo).Alto
-                        SonidoColisionCuetes.Ctlcontrols.play()
+                        ' The zero-sized spares at the ends of both arrays meet here every frame: only a
+                        ' real shot plays the sound.
+                        If d.Alto > 0 Then SonidoColisionCuetes.Ctlcontrols.play()
                     End If
                     indexEnemigo = indexEnemigo + 1
                 Next

@@ -158,6 +158,8 @@ Public Class JuegoTests
     <Fact>
     Public Sub LosDisparosQueSeTocanSeVanYElQueTocaLaNaveAcabaElJuego()
         Empieza()
+        Cuadro()
+        Assert.DoesNotContain("ColisionCuetes", Salida.ToString())
         PonDisparo("Disparos", 300, 400)
         PonDisparo("DisparosEnemigos", 300, 340)
         Cuadro()
