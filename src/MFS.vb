@@ -759,6 +759,8 @@ Module MFS
     Public Function FreeFolderPath(ByVal InFolder As String, _
                                    Optional ByVal FolderName As String = "Tempo") As String
 
+        On Error Resume Next
+
         Dim objfso As Object
         Dim objactionFolder As Object
         Dim NewPath As String
@@ -858,7 +860,7 @@ Module MFS
 
         If Len(FileOrFolderPath) < 4 Then
 
-            StringParentFolder = FileOrFolderPath
+            Return FileOrFolderPath
 
         End If
 
@@ -1225,7 +1227,7 @@ Module MFS
         Dim FSO As New Scripting.FileSystemObject
         Dim StrP As String = FolderPath
 
-        Do While FSO.FolderExists(StrP)
+        Do Until FSO.FolderExists(StrP)
 
             If Len(StrP) < 4 Then
 
@@ -1704,6 +1706,7 @@ Module MFS
 
         FileDelete(FilePath)
         FileWriteData = False
+        Err.Clear()
 
         Dim numFile As Integer = FreeFile()
 
@@ -2044,7 +2047,7 @@ Module MFS
         FilePut(numFile, Title3)
         ColumnsCount = UBound(DataSheets.Column) + 1
         FilePut(numFile, ColumnsCount)
-        ItemsCount = UBound(DataSheets.Column(1).Item) + 1
+        ItemsCount = UBound(DataSheets.Column(0).Item) + 1
         FilePut(numFile, ItemsCount)
 
         For X = LBound(DataSheets.Column) To UBound(DataSheets.Column)
@@ -2101,7 +2104,7 @@ Module MFS
         FilePut(numFile, Title)
         ColumnsCount = UBound(DataSheets.Column) + 1
         FilePut(numFile, ColumnsCount)
-        ItemsCount = UBound(DataSheets.Column(1).Item) + 1
+        ItemsCount = UBound(DataSheets.Column(0).Item) + 1
         FilePut(numFile, ItemsCount)
 
         For X = LBound(DataSheets.Column) To UBound(DataSheets.Column)
@@ -2929,7 +2932,7 @@ Module MFS
         FilePut(numFile, Title2, -1, False)
         ColumnsCount = UBound(DataSheets.Column) + 1
         FilePut(numFile, ColumnsCount)
-        ItemsCount = UBound(DataSheets.Column(1).Item) + 1
+        ItemsCount = UBound(DataSheets.Column(0).Item) + 1
         FilePut(numFile, ItemsCount)
 
         If ColumnsCount < 1 Then
