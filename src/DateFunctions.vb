@@ -40,8 +40,8 @@ Module DateFunctions
     End Function
     Function MismoMes(ByVal Fecha1 As Date, ByVal Fecha2 As Date) As Boolean
         MismoMes = False
-        ' Compares the month only, so March of two different years gives True.
-        If DateFunctions.Mes(Fecha1) = DateFunctions.Mes(Fecha2) Then MismoMes = True
+        ' Compares the month and the year, so March of two different years gives False.
+        If DateFunctions.Mes(Fecha1) = DateFunctions.Mes(Fecha2) And DateFunctions.Ano(Fecha1) = DateFunctions.Ano(Fecha2) Then MismoMes = True
     End Function
     Function MismoDia(ByVal Fecha1 As Date, ByVal Fecha2 As Date) As Boolean
         MismoDia = False
@@ -172,7 +172,8 @@ Module DateFunctions
         On Error Resume Next
         Dim DiaSemana1 As Integer, Dia0 As Date, I As Integer, J As Integer, S1 As Integer
 
-        ' Starts at 1 and adds one per Monday on or before Fecha, 1 January included.
+        ' Starts at 1 and adds one per Monday on or before Fecha, 1 January left out as in
+        ' NumeroSemanasMes.
         S1 = S1 + 1
         For I = 1 To 12
             For J = 1 To 31
@@ -182,7 +183,7 @@ Module DateFunctions
                     Exit For
                 End If
                 If Dia0 > Fecha Then Exit For
-                If DiaSemana(Dia0) = 1 Then S1 = S1 + 1
+                If DiaSemana(Dia0) = 1 And (I <> 1 Or J <> 1) Then S1 = S1 + 1
             Next J
         Next I
         Return S1
@@ -193,8 +194,8 @@ Module DateFunctions
         Dim Dia As Integer, Mes As Integer, Ano As Integer, I As Integer, J As Integer, D As Integer, Fecha0 As Date
 
 
-        ' Sums the month lengths from NumeroDiasMes, so the total follows the same Mod 4 leap
-        ' rule: 366 or 365.
+        ' Sums the month lengths from NumeroDiasMes, so the total follows the same Gregorian
+        ' leap rule: 366 or 365.
         For I = 1 To 12
             Fecha0 = CDate("01/" & I & "/" & DateFunctions.Ano(Fecha))
             D = DateFunctions.NumeroDiasMes(Fecha0)
@@ -212,9 +213,9 @@ Module DateFunctions
 
         Mes0 = CInt(DateFunctions.Mes(Fecha))
         Ano0 = CInt(DateFunctions.Ano(Fecha))
-        ' The leap year rule here is only Ano0 Mod 4 = 0. Such a year gives 29 for February, and
-        ' any other year falls through to the 28-day table.
-        Bisi = (Ano0 Mod 4)
+        ' The Gregorian leap rule: a leap year gives 29 for February, and any other year falls
+        ' through to the 28-day table.
+        Bisi = If(Date.IsLeapYear(Ano0), 0, 1)
 
         If Bisi = 0 Then
             Select Case Mes0

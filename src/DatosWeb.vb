@@ -1,9 +1,12 @@
 ''' <summary>
-''' CrearFactura builds the invoice page as one string; CrearTabla always returns Nothing.
+''' CrearFactura builds the invoice page as one string; CrearTabla gives the HTML table of a data
+''' sheet through HTMLCode.HTMLTableCode, with neither head nor foot.
 ''' </summary>
 Module DatosWeb
     Public Function CrearTabla(ByRef Tabla As MFS.MFSFileDataSheetsColumn) As String
         On Error Resume Next
+        Dim SinFilas As New MFS.MFSFileDataSheetsColumn With {.Column = New MFS.MFSFileDataSheetsItem(0) {}}
+        Return HTMLCode.HTMLTableCode(Tabla, SinFilas, SinFilas)
     End Function
     Public Function CrearFactura(ByVal Titulo As String, ByVal DireccionLogo As String, ByVal NombreEmpresa As String, ByVal DireccionEmpresa As String, ByVal NumeroVenta As String, ByVal NombreCliente As String, ByVal FechaFactura As String, ByVal PrecioTotal As String, ByRef Articulos As String()) As String
         Dim Retorno As String = Nothing
