@@ -113,12 +113,16 @@ Namespace Scripting
 
     End Class
 
-    Public Class File
+    ''' <summary>
+    ''' What a file and a folder share: the path, the name (setting it renames), the parent folder
+    ''' and the drive.
+    ''' </summary>
+    Public MustInherit Class Elemento
 
-        Private Ruta As String
+        Protected Ruta As String
 
-        Friend Sub New(ByVal FilePath As String)
-            Ruta = FilePath
+        Friend Sub New(ByVal ElementPath As String)
+            Ruta = ElementPath
         End Sub
 
         Public ReadOnly Property Path As String
@@ -133,49 +137,12 @@ Namespace Scripting
             End Get
             Set(ByVal value As String)
                 Dim Nueva As String = IO.Path.Combine(IO.Path.GetDirectoryName(Ruta), value)
-                IO.File.Move(Ruta, Nueva)
+                Mover(Ruta, Nueva)
                 Ruta = Nueva
             End Set
         End Property
 
-        Public ReadOnly Property ParentFolder As Folder
-            Get
-                Return New Folder(IO.Path.GetDirectoryName(Ruta))
-            End Get
-        End Property
-
-        Public ReadOnly Property Drive As Drive
-            Get
-                Return New Drive(New DriveInfo(IO.Path.GetPathRoot(Ruta)))
-            End Get
-        End Property
-
-    End Class
-
-    Public Class Folder
-
-        Private Ruta As String
-
-        Friend Sub New(ByVal FolderPath As String)
-            Ruta = FolderPath
-        End Sub
-
-        Public ReadOnly Property Path As String
-            Get
-                Return Ruta
-            End Get
-        End Property
-
-        Public Property Name As String
-            Get
-                Return IO.Path.GetFileName(Ruta)
-            End Get
-            Set(ByVal value As String)
-                Dim Nueva As String = IO.Path.Combine(IO.Path.GetDirectoryName(Ruta), value)
-                Directory.Move(Ruta, Nueva)
-                Ruta = Nueva
-            End Set
-        End Property
+        Protected MustOverride Sub Mover(ByVal Origen As String, ByVal Destino As String)
 
         ''' <summary>
         ''' Nothing for the root folder.
@@ -194,6 +161,32 @@ Namespace Scripting
             End Get
         End Property
 
+    End Class
+
+    Public Class File
+        Inherits Elemento
+
+        Friend Sub New(ByVal FilePath As String)
+            MyBase.New(FilePath)
+        End Sub
+
+        Protected Overrides Sub Mover(ByVal Origen As String, ByVal Destino As String)
+            IO.File.Move(Origen, Destino)
+        End Sub
+
+    End Class
+
+    Public Class Folder
+        Inherits Elemento
+
+        Friend Sub New(ByVal FolderPath As String)
+            MyBase.New(FolderPath)
+        End Sub
+
+        Protected Overrides Sub Mover(ByVal Origen As String, ByVal Destino As String)
+            Directory.Move(Origen, Destino)
+        End Sub
+
         ''' <summary>
         ''' The bytes of every file in the folder and its sub-folders.
         ''' </summary>
@@ -209,21 +202,13 @@ Namespace Scripting
 
         Public ReadOnly Property Files As List(Of File)
             Get
-                Dim Lista As New List(Of File)
-                For Each Archivo As String In Directory.GetFiles(Ruta)
-                    Lista.Add(New File(Archivo))
-                Next
-                Return Lista
+                Return Directory.GetFiles(Ruta).Select(Function(Archivo) New File(Archivo)).ToList()
             End Get
         End Property
 
         Public ReadOnly Property SubFolders As List(Of Folder)
             Get
-                Dim Lista As New List(Of Folder)
-                For Each Carpeta As String In Directory.GetDirectories(Ruta)
-                    Lista.Add(New Folder(Carpeta))
-                Next
-                Return Lista
+                Return Directory.GetDirectories(Ruta).Select(Function(Carpeta) New Folder(Carpeta)).ToList()
             End Get
         End Property
 

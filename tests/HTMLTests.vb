@@ -1,11 +1,5 @@
 Public Class HTMLTests
 
-    Private Shared Function Hoja(ParamArray Filas As String()()) As MFS.MFSFileDataSheetsColumn
-        Dim Resultado As MFS.MFSFileDataSheetsColumn
-        Resultado.Column = Filas.Select(Function(f) New MFS.MFSFileDataSheetsItem With {.Item = f}).ToArray()
-        Return Resultado
-    End Function
-
     <Fact>
     Public Sub HTMLCodeConstruyeLaPagina()
         Dim N As String = vbNewLine

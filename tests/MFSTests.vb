@@ -25,12 +25,6 @@ Public Class MFSTests
         Return Ruta
     End Function
 
-    Private Function Hoja(ParamArray Columnas As String()()) As MFS.MFSFileDataSheetsColumn
-        Dim Resultado As MFS.MFSFileDataSheetsColumn
-        Resultado.Column = Columnas.Select(Function(c) New MFS.MFSFileDataSheetsItem With {.Item = c}).ToArray()
-        Return Resultado
-    End Function
-
     Private Function Columnas(ByVal Leida As MFS.MFSFileDataSheetsColumn) As String()()
         Return Leida.Column.Select(Function(c) c.Item).ToArray()
     End Function

@@ -1,9 +1,10 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Reads and calls the private members of the program's classes.
+''' What the tests share: the private members of the program's classes, read and called, and data
+''' sheets made from arrays.
 ''' </summary>
-Module Reflejo
+Module Ayudas
 
     Private Const Todos As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
@@ -19,6 +20,12 @@ Module Reflejo
 
     Function Llama(ByVal Objeto As Object, ByVal Nombre As String, ParamArray Argumentos As Object()) As Object
         Return Objeto.GetType().GetMethod(Nombre, Todos).Invoke(Objeto, Argumentos)
+    End Function
+
+    Function Hoja(ParamArray Columnas As String()()) As MFS.MFSFileDataSheetsColumn
+        Dim Resultado As MFS.MFSFileDataSheetsColumn
+        Resultado.Column = Columnas.Select(Function(c) New MFS.MFSFileDataSheetsItem With {.Item = c}).ToArray()
+        Return Resultado
     End Function
 
 End Module
