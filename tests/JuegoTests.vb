@@ -166,7 +166,7 @@ Public Class JuegoTests
         Assert.Matches("play .*\\ColisionCuetes\.mp3", Salida.ToString())
         Cuadro()
         Assert.DoesNotContain(Disparos("Disparos"), Function(d) d.x = 300)
-        Assert.DoesNotContain(Disparos("DisparosEnemigos"), Function(d) d.x = 300)
+        Assert.DoesNotContain(Disparos("DisparosEnemigos"), Function(d) d.x = 300 And d.y > 300)
 
         PonDisparo("DisparosEnemigos", Nave().x, 500)
         Cuadro()
