@@ -33,7 +33,7 @@ Namespace Scripting
         ''' <summary>
         ''' The full path with "/" separators and no trailing separator, but for the root.
         ''' </summary>
-        Friend Shared Function Ruta(ByVal PathSpec As String) As String
+        Private Shared Function Ruta(ByVal PathSpec As String) As String
             Dim Completa As String = Path.GetFullPath(PathSpec.Replace("\"c, "/"c))
             If Completa.Length > 1 Then Completa = Completa.TrimEnd("/"c)
             Return Completa

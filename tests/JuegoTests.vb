@@ -79,7 +79,6 @@ Public Class JuegoTests
     <Fact>
     Public Sub LaSComienzaUnaPartidaConTresFilasDeOnceAndroides()
         Tecla(Keys.S)
-        Assert.Contains("play ", Salida.ToString())
         Assert.Matches("play .*\\MusicaJuego\.mp3", Salida.ToString())
         Cuadro()
 
