@@ -573,6 +573,7 @@ Module MFS
 
             Dim PositionWord As Long
             PositionWord = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
+            If PositionWord > 0 Then PositionWord = PositionWord + Len(WordStrings) - 1
 
             If IncludedWord = False Then
                 PositionWord = PositionWord - Len(WordStrings)
@@ -590,6 +591,7 @@ Module MFS
 
             Dim PositionWord As Long
             PositionWord = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
+            If PositionWord > 0 Then PositionWord = PositionWord + Len(WordStrings) - 1
 
             If IncludedWord = False Then
                 PositionWord = PositionWord - Len(WordStrings)
@@ -1246,7 +1248,7 @@ Module MFS
                 Else
 
                     FolderCreate = True
-                    Exit Do
+                    StrP = FolderPath
 
                 End If
 
@@ -1343,7 +1345,9 @@ Module MFS
 
         FileExecute = False
 
-        If Shell(FilePath, AppWinStyle.NormalFocus, False, -1) <> Nothing Then
+        Dim ProcessID As Integer = Shell(FilePath, AppWinStyle.NormalFocus, False, -1)
+
+        If ProcessID <> Nothing Then
             FileExecute = True
         Else
             FileExecute = False
@@ -1369,6 +1373,10 @@ Module MFS
         FName = FSO.GetFileName(FilePath)
 
         If NameAndExtension = True Then
+
+            FileName = FName
+
+        ElseIf FileExtension(FilePath) = "" Then
 
             FileName = FName
 

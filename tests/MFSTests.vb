@@ -48,6 +48,7 @@ Public Class MFSTests
         Assert.Equal(Carpeta & "\sub1", MFS.FreeFolderPath(Carpeta & "\", "sub"))
         Assert.Equal("datos.txt", MFS.FileName(Texto))
         Assert.Equal("datos", MFS.FileName(Texto, False))
+        Assert.Equal("README", MFS.FileName(Carpeta & "\README", False))
         Assert.Equal("txt", MFS.FileExtension(Texto))
         Assert.True(MFS.FileExist(Texto))
         Assert.True(MFS.FolderExist(Carpeta))
@@ -85,6 +86,8 @@ Public Class MFSTests
         Assert.True(MFS.FolderCreate(Nueva))
         Assert.True(Directory.Exists(Nueva))
         Assert.False(MFS.FolderCreate(Nueva))
+        Assert.True(MFS.FolderCreate(Carpeta & "\p\q\r"))
+        Assert.True(Directory.Exists(Carpeta & "/p/q/r"))
 
         Directory.CreateDirectory(Nueva & "/hija")
         File.WriteAllText(Nueva & "/uno.mp3", "123")
@@ -231,6 +234,19 @@ Public Class MFSTests
         Assert.True(MFS.FileExecute("/bin/true"))
         Assert.True(MFS.FileShellRunFile("/bin/true"))
         Assert.False(MFS.FileShellRunFile(""))
+        Assert.False(MFS.FileExecute(Carpeta & "\falta.exe"))
+        Assert.False(MFS.FileShellRunFile(Carpeta & "\falta.exe"))
+    End Sub
+
+    <Fact>
+    Public Sub ElTipoDeDiscoSaleDelDisco()
+        Assert.True(MFS.DriveIsFixedDrive("/"))
+        Assert.False(MFS.DriveIsRAMDrive("/"))
+        Assert.False(MFS.DriveIsCDROMDrive("/"))
+        Assert.False(MFS.DriveIsFixedDrive("Q:"))
+        Assert.False(MFS.DriveIsRAMDrive("Q:"))
+        Assert.False(MFS.DriveIsCDROMDrive("Q:"))
+        Assert.Equal("Z:", MFS.FreeDriveLetter())
     End Sub
 
     <Fact>
@@ -286,6 +302,10 @@ Public Class MFSTests
         Assert.Equal("clave", MFS.ToPositionWord("clave=valor", "=", MFS.MFSStringsDirection.ToRight, False))
         Assert.Equal("=valor", MFS.ToPositionWord("clave=valor", "=", MFS.MFSStringsDirection.ToLeft))
         Assert.Equal("valor", MFS.ToPositionWord("clave=valor", "=", MFS.MFSStringsDirection.ToLeft, False))
+        Assert.Equal("uno DOS", MFS.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToRight))
+        Assert.Equal("uno ", MFS.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToRight, False))
+        Assert.Equal("DOS tres", MFS.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToLeft))
+        Assert.Equal(" tres", MFS.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToLeft, False))
     End Sub
 
     <Fact>
