@@ -6,7 +6,9 @@ Module DatosWeb
     Public Function CrearTabla(ByRef Tabla As MFS.MFSFileDataSheetsColumn) As String
         On Error Resume Next
         Dim SinFilas As New MFS.MFSFileDataSheetsColumn With {.Column = New MFS.MFSFileDataSheetsItem(0) {}}
-        Return HTMLCode.HTMLTableCode(Tabla, SinFilas, SinFilas)
+        Dim Filas As MFS.MFSFileDataSheetsColumn = Tabla
+        ReDim Preserve Filas.Column(UBound(Tabla.Column) + 1)
+        Return HTMLCode.HTMLTableCode(Filas, SinFilas, SinFilas)
     End Function
     Public Function CrearFactura(ByVal Titulo As String, ByVal DireccionLogo As String, ByVal NombreEmpresa As String, ByVal DireccionEmpresa As String, ByVal NumeroVenta As String, ByVal NombreCliente As String, ByVal FechaFactura As String, ByVal PrecioTotal As String, ByRef Articulos As String()) As String
         Dim Retorno As String = Nothing

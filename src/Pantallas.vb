@@ -179,10 +179,11 @@ Module Pantallas
         Else
             'Reposicionamos el valor en el eje X
             PosicionDelCuadro.Left = MedidasDeLaPantalla.Width - (DimensionesDelCuadro.Width + 2)
+            If Not (PosicionDelCuadro.Top + DimensionesDelCuadro.Height > MedidasDeLaPantalla.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDeLaPantalla.Height) Then PosicionDelCuadro.Top = MedidasDeLaPantalla.Height - (DimensionesDelCuadro.Height + 2)
             'Volcamos los valores de la posicion en el valor de salida
             Retorno.Left = PosicionDelCuadro.Left
-            ' Only Left is recalculated here, and Top is kept as passed. Example: width 1920 and a
-            ' 400 px box give Left 1518. The caller's ByRef value is updated as well.
+            ' Left is recalculated here, and Top by the same rule as above. Example: width 1920 and
+            ' a 400 px box give Left 1518. The caller's ByRef value is updated as well.
             Retorno.Top = PosicionDelCuadro.Top
         End If
         Return Retorno
@@ -239,10 +240,7 @@ Module Pantallas
         'Creamos la variable de salida
         Dim Retorno As Boolean = False
         'Validamos la posición izquierda.
-        If EsteObjeto.Left > DentroDeEsteObjeto.Left And EsteObjeto.Width < DentroDeEsteObjeto.Width Then
-            'Si es verdadera, a la salida le asignamos un valor positivo.
-            Retorno = True
-        ElseIf EsteObjeto.Top > DentroDeEsteObjeto.Top And EsteObjeto.Height < DentroDeEsteObjeto.Height Then
+        If EsteObjeto.Left >= DentroDeEsteObjeto.Left And EsteObjeto.Top >= DentroDeEsteObjeto.Top And EsteObjeto.Left + EsteObjeto.Width <= DentroDeEsteObjeto.Left + DentroDeEsteObjeto.Width And EsteObjeto.Top + EsteObjeto.Height <= DentroDeEsteObjeto.Top + DentroDeEsteObjeto.Height Then
             'Si es verdadera, a la salida le asignamos un valor positivo.
             Retorno = True
         End If
@@ -265,14 +263,14 @@ Module Pantallas
         Dim MedidasDeLaPantalla As PantallasMedidasObjeto = MedidasPantalla()
         'Validamos la posicion izquierda
         If MedidasDeLaPantalla.Left > MedidasDelObjeto.Left Then
-            ' The tests run in order, and the first that holds sets True. The object's Width and
-            ' Height are compared as sizes alone, without adding its Left or Top.
+            ' The tests run in order, and the first that holds sets True. The object's right and
+            ' bottom edges (Left + Width, Top + Height) are compared with the screen's.
             Retorno = True
         ElseIf MedidasDeLaPantalla.Top > MedidasDelObjeto.Top Then
             Retorno = True
-        ElseIf MedidasDeLaPantalla.Width < MedidasDelObjeto.Width Then
+        ElseIf MedidasDeLaPantalla.Left + MedidasDeLaPantalla.Width < MedidasDelObjeto.Left + MedidasDelObjeto.Width Then
             Retorno = True
-        ElseIf MedidasDeLaPantalla.Height < MedidasDelObjeto.Height Then
+        ElseIf MedidasDeLaPantalla.Top + MedidasDeLaPantalla.Height < MedidasDelObjeto.Top + MedidasDelObjeto.Height Then
             Retorno = True
         End If
         'Devolvemos el valor

@@ -111,6 +111,7 @@ Module ProcesosSystem
             ' If the word is not found, InStr returns 0 and the result is "". With IncludedWord
             ' False the length turns negative, Left fails, and the result stays Nothing.
             PositionWord = InStr(Uno, TextStrings, WordStrings, CompareMethod.Text)
+            If PositionWord > 0 Then PositionWord += Len(WordStrings) - 1
             If IncludedWord = False Then
                 PositionWord -= Len(WordStrings)
                 ToPositionWord = Left(TextStrings, PositionWord)
@@ -123,6 +124,7 @@ Module ProcesosSystem
             TextStrings = StrReverse(TextStrings)
             WordStrings = StrReverse(WordStrings)
             PositionWord = InStr(Uno, TextStrings, WordStrings, CompareMethod.Text)
+            If PositionWord > 0 Then PositionWord += Len(WordStrings) - 1
             If IncludedWord = False Then
                 PositionWord -= Len(WordStrings)
                 ToPositionWord = StrReverse(Left(TextStrings, PositionWord))

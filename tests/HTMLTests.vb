@@ -70,10 +70,15 @@ Public Class HTMLTests
                      "</BODY>" & vbCrLf & "</HTML>", Factura)
 
         Dim N As String = vbNewLine
-        Assert.Equal("<table border=""1"" >" & N & N & "<TBODY>" & N &
-                     N & "<tr>" & N & "<td align=""center"" valign=""center"" >a</td>" & N & "</tr>" &
-                     N & "<tr>" & N & "<td align=""center"" valign=""center"" >b</td>" & N & "</tr>" & N & "</TBODY>" & N & "</table>" & N,
-                     DatosWeb.CrearTabla(Hoja({"a"}, {"b"}, Nothing)))
+        Dim Fila As Func(Of String(), String) = Function(Celdas) N & "<tr>" & N & String.Concat(Celdas.Select(Function(c) "<td align=""center"" valign=""center"" >" & c & "</td>" & N)) & "</tr>"
+        Dim Ruta As String = Path.GetTempFileName()
+        Try
+            Assert.True(MFS.FileWriteDataSheets(Ruta, Hoja({"Ana", "Luis", "Eva"}, {"10", "20", "30"})))
+            Assert.Equal("<table border=""1"" >" & N & N & "<TBODY>" & N & Fila({"Ana", "Luis", "Eva"}) & Fila({"10", "20", "30"}) & N & "</TBODY>" & N & "</table>" & N,
+                         DatosWeb.CrearTabla(MFS.FileReadDataSheets(Ruta)))
+        Finally
+            File.Delete(Ruta)
+        End Try
     End Sub
 
     <Fact>

@@ -35,6 +35,9 @@ Public Class PantallasTests
         Dim Abajo As Pantallas.PantallasPosicionObjeto = Posicion(100, Area.Height - 10)
         Assert.Equal(Posicion(100, Area.Height - 102), Pantallas.PosicionLibre(Abajo, Cuadro))
 
+        Dim Esquina As Pantallas.PantallasPosicionObjeto = Posicion(Area.Width - 44, Area.Height - 48)
+        Assert.Equal(Posicion(Area.Width - 202, Area.Height - 102), Pantallas.PosicionLibre(Esquina, Cuadro))
+
         Dim Ancho As Pantallas.PantallasMedidasObjeto = Medidas(0, 0, Area.Width + 1, 100)
         Assert.Equal(Posicion(0, 0), Pantallas.PosicionLibre(Dentro, Ancho))
     End Sub
@@ -43,11 +46,17 @@ Public Class PantallasTests
     Public Sub EncajaElObjetoYNoEncajaEnPantalla()
         Dim Caja As Pantallas.PantallasMedidasObjeto = Medidas(0, 0, 500, 500)
         Assert.True(Pantallas.EncajaElObjeto(Medidas(10, 10, 100, 100), Caja))
-        Assert.True(Pantallas.EncajaElObjeto(Medidas(0, 10, 100, 100), Caja))
-        Assert.False(Pantallas.EncajaElObjeto(Medidas(0, 0, 100, 100), Caja))
-        Assert.False(Pantallas.EncajaElObjeto(Medidas(10, 0, 600, 100), Caja))
+        Assert.True(Pantallas.EncajaElObjeto(Medidas(0, 0, 100, 100), Caja))
+        Assert.True(Pantallas.EncajaElObjeto(Medidas(400, 400, 100, 100), Caja))
+        Assert.False(Pantallas.EncajaElObjeto(Medidas(-1, 10, 100, 100), Caja))
+        Assert.False(Pantallas.EncajaElObjeto(Medidas(10, 10, 100, 9999), Caja))
+        Assert.False(Pantallas.EncajaElObjeto(Medidas(450, 10, 100, 100), Caja))
+        Assert.False(Pantallas.EncajaElObjeto(Medidas(600, 600, 100, 100), Caja))
 
         Assert.False(Pantallas.NoEncajaEnPantalla(Medidas(Area.Left + 10, Area.Top + 10, 100, 100)))
+        Assert.False(Pantallas.NoEncajaEnPantalla(Medidas(Area.Right - 100, Area.Bottom - 100, 100, 100)))
+        Assert.True(Pantallas.NoEncajaEnPantalla(Medidas(Area.Right - 24, Area.Top + 10, 100, 100)))
+        Assert.True(Pantallas.NoEncajaEnPantalla(Medidas(Area.Left + 10, Area.Bottom - 68, 100, 100)))
         Assert.True(Pantallas.NoEncajaEnPantalla(Medidas(Area.Left - 1, Area.Top + 10, 100, 100)))
         Assert.True(Pantallas.NoEncajaEnPantalla(Medidas(Area.Left + 10, Area.Top - 1, 100, 100)))
         Assert.True(Pantallas.NoEncajaEnPantalla(Medidas(Area.Left + 10, Area.Top + 10, Area.Width + 1, 100)))

@@ -47,6 +47,10 @@ Public Class ProcesosTests
         Assert.Equal("=valor", ProcesosSystem.ToPositionWord("clave=valor", "=", MFS.MFSStringsDirection.ToRight))
         Assert.Equal("valor", ProcesosSystem.ToPositionWord("clave=valor", "=", MFS.MFSStringsDirection.ToRight, False))
         Assert.Equal("", ProcesosSystem.ToPositionWord("clave", "=", MFS.MFSStringsDirection.ToLeft))
+        Assert.Equal("uno DOS", ProcesosSystem.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToLeft))
+        Assert.Equal("uno ", ProcesosSystem.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToLeft, False))
+        Assert.Equal("DOS tres", ProcesosSystem.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToRight))
+        Assert.Equal(" tres", ProcesosSystem.ToPositionWord("uno DOS tres", "dos", MFS.MFSStringsDirection.ToRight, False))
     End Sub
 
     <Fact>
