@@ -1372,11 +1372,7 @@ Module MFS
 
         FName = FSO.GetFileName(FilePath)
 
-        If NameAndExtension = True Then
-
-            FileName = FName
-
-        ElseIf FileExtension(FilePath) = "" Then
+        If NameAndExtension = True Or FileExtension(FilePath) = "" Then
 
             FileName = FName
 
