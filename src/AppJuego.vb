@@ -604,10 +604,10 @@ Public Class AppJuego
     Private Sub TiempoAcercarEnemigo_Tick(sender As Object, e As EventArgs) Handles TiempoAcercarEnemigo.Tick
         Dim Indice As Integer = 0
         For Each Enemigo As ObjetoEnemigo In Enemigos
-            ' Every element is checked, hit enemies and the spare included. The bottom row starts
-            ' at y = 80, passes 600 after 15 moves, so the game ends on the 16th tick, 160 s in.
-            ' As in VerificaContacto, the music stops and the end sound plays.
-            If Enemigo.y > ZonaJuego.Height Then
+            ' Only living enemies count; hit enemies and the spare go on down unseen. The bottom
+            ' row starts at y = 80, passes 600 after 15 moves, so the game ends on the 16th tick,
+            ' 160 s in. As in VerificaContacto, the music stops and the end sound plays.
+            If Enemigo.Estado = "vivo" And Enemigo.y > ZonaJuego.Height Then
                 Juego.Estado = "gameover"
                 SonidoMusicaJuego.Ctlcontrols.stop()
                 SonidoFinJuego.Ctlcontrols.play()

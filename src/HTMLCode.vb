@@ -46,8 +46,8 @@ Module HTMLCode
         ToCenter
     End Enum
     ''' <summary>
-    ''' In header and footer cells, ToCenter is written as valign "middle", and ToTop and ToBottom
-    ''' as "top" and "bottom".
+    ''' In header, footer and body cells, ToCenter is written as valign "middle", and ToTop and
+    ''' ToBottom as "top" and "bottom".
     ''' </summary>
     Public Enum HTMLTableAlignPositionVertical
         ToTop
@@ -139,14 +139,14 @@ Module HTMLCode
         ' The default "" counts as Nothing here, so an empty style writes no style attribute.
         If StyleTextCode = Nothing Then
             If LinkInNewPage = True Then
-                HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & " target=" & Chr(34) & "BLANK" & Chr(34) & ">" & TextCodeLink & "</a>"
+                HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & " target=" & Chr(34) & "_blank" & Chr(34) & ">" & TextCodeLink & "</a>"
             Else
                 HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & ">" & TextCodeLink & "</a>"
             End If
 
         Else
             If LinkInNewPage = True Then
-                HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & " target=" & Chr(34) & "BLANK" & Chr(34) & ">" & TextCodeLink & "</a>"
+                HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & " target=" & Chr(34) & "_blank" & Chr(34) & ">" & TextCodeLink & "</a>"
             Else
                 HTMLLinkCode = "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & ">" & TextCodeLink & "</a>"
             End If
@@ -499,7 +499,7 @@ Module HTMLCode
                             For Contador = 0 To UBound(ObjetosBodyTabla.Column) - 1
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<tr>"
                                 For Each CadenaAmostrar In ObjetosBodyTabla.Column(Contador).Item
-                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "center" & Chr(34) & " valign=" & Chr(34) & "center" & Chr(34) & " >" & CadenaAmostrar & "</td>"
+                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "center" & Chr(34) & " valign=" & Chr(34) & "middle" & Chr(34) & " >" & CadenaAmostrar & "</td>"
                                 Next
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "</tr>"
                             Next
@@ -507,7 +507,7 @@ Module HTMLCode
                             For Contador = 0 To UBound(ObjetosBodyTabla.Column) - 1
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<tr>"
                                 For Each CadenaAmostrar In ObjetosBodyTabla.Column(Contador).Item
-                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "left" & Chr(34) & " valign=" & Chr(34) & "center" & Chr(34) & " >" & CadenaAmostrar & "</td>"
+                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "left" & Chr(34) & " valign=" & Chr(34) & "middle" & Chr(34) & " >" & CadenaAmostrar & "</td>"
                                 Next
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "</tr>"
                             Next
@@ -515,7 +515,7 @@ Module HTMLCode
                             For Contador = 0 To UBound(ObjetosBodyTabla.Column) - 1
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<tr>"
                                 For Each CadenaAmostrar In ObjetosBodyTabla.Column(Contador).Item
-                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "right" & Chr(34) & " valign=" & Chr(34) & "center" & Chr(34) & " >" & CadenaAmostrar & "</td>"
+                                    RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "<td align=" & Chr(34) & "right" & Chr(34) & " valign=" & Chr(34) & "middle" & Chr(34) & " >" & CadenaAmostrar & "</td>"
                                 Next
                                 RetornoTablaHTML = RetornoTablaHTML & vbNewLine & "</tr>"
                             Next

@@ -382,7 +382,7 @@ Module MFS
             HexaString = Left(HexStrings, 2)
             AuxHexa = AuxHex & CharByHex(HexaString)
             AuxHex = AuxHexa
-            HexStrings = Right(HexStrings, Len(HexStrings) - 2)
+            HexStrings = Mid(HexStrings, 3)
         Loop
 
         CharResult = AuxHex
@@ -1309,13 +1309,13 @@ Module MFS
         objConfig.ShowWindow = 1
         objProcess = objWMIService.Get("Win32_Process")
 
-        intReturn = objProcess.Create(FilePath, vbNull, objConfig, intProcessID)
+        objWatcher = objWMIService.ExecNotificationQuery("SELECT * FROM Win32_ProcessStopTrace")
+
+        intReturn = objProcess.Create(FilePath, Nothing, objConfig, intProcessID)
 
         If intReturn <> 0 Then
             Exit Function
         End If
-
-        objWatcher = objWMIService.ExecNotificationQuery("SELECT * FROM Win32_ProcessStopTrace")
 
         Do
             objStopEvent = objWatcher.NextEvent
@@ -2241,6 +2241,8 @@ Module MFS
 
                         MsgBox("Cancelado por el usuario", MsgBoxStyle.Critical, "Cancelado")
 
+                        FileClose(numFile)
+
                         Return Nothing
 
                     End If
@@ -2282,6 +2284,8 @@ Module MFS
             If ReadString <> ReadSecureString(TSecure) Then
 
                 MsgBox("Contraseña incorrecta", MsgBoxStyle.Critical, "Contraseña incorrecta")
+
+                FileClose(numFile)
 
                 Exit Function
 

@@ -1,8 +1,8 @@
 Imports Shell32
 ''' <summary>
-''' These routines drive session and power actions through the shell, WMI or a command line. Nearly
-''' every routine uses On Error Resume Next, so a failure is silent and the caller gets nothing to
-''' check.
+''' These routines drive session and power actions through the shell, WMI, Windows Forms' power
+''' call or a command line. Nearly every routine uses On Error Resume Next, so a failure is silent
+''' and the caller gets nothing to check.
 ''' </summary>
 Module Machine
 
@@ -193,10 +193,8 @@ Module Machine
     Public Sub SuspendMachine(ByRef HandleInt As Integer)
         'Anulamos la captación de errores
         On Error Resume Next
-        'Programa
-        Dim Program As String = "rundll32.exe PowrProf.dll, SetSuspendState"
-        'Ejecutamos el programa
-        Call MFS.FileRunCommand(HandleInt, Program)
+        'Suspendemos sin hibernar, sin forzar y dejando los eventos de activación
+        Application.SetSuspendState(PowerState.Suspend, False, False)
     End Sub
 
     ''' <summary>

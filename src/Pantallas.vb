@@ -19,7 +19,7 @@ Module Pantallas
     ''' Establece la posicion del cursor en las coordenadas obtenidas del click del ratón.
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="SetCursorPos")>
-    Private Function SetCursorPos(ByRef lpPoint As POINT_API) As Boolean
+    Private Function SetCursorPos(ByVal X As Integer, ByVal Y As Integer) As Boolean
     End Function
 
 #End Region
@@ -159,27 +159,27 @@ Module Pantallas
             Exit Function
         End If
         'comprobamos si hay que moverlo en el eje X
-        If PosicionDelCuadro.Left + DimensionesDelCuadro.Width > MedidasDeLaPantalla.Left And PosicionDelCuadro.Left + DimensionesDelCuadro.Width < MedidasDeLaPantalla.Width Then
+        If PosicionDelCuadro.Left >= MedidasDeLaPantalla.Left And PosicionDelCuadro.Left + DimensionesDelCuadro.Width < MedidasDeLaPantalla.Left + MedidasDeLaPantalla.Width Then
             'Comprobamos si hay que moverlo en el eje Y
-            If PosicionDelCuadro.Top + DimensionesDelCuadro.Height > MedidasDeLaPantalla.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDeLaPantalla.Height Then
+            If PosicionDelCuadro.Top >= MedidasDeLaPantalla.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDeLaPantalla.Top + MedidasDeLaPantalla.Height Then
                 'Si no sale de la pantalla indicamos los valores de Salida para notificar que no se ha necesitado mover el objeto.
                 Retorno.Left = PosicionDelCuadro.Left
                 ' Neither edge needed moving, so the position is returned as passed.
                 Retorno.Top = PosicionDelCuadro.Top
             Else
                 'Reposicionamos el valor en el eje Y
-                PosicionDelCuadro.Top = MedidasDeLaPantalla.Height - (DimensionesDelCuadro.Height + 2)
+                PosicionDelCuadro.Top = MedidasDeLaPantalla.Top + MedidasDeLaPantalla.Height - (DimensionesDelCuadro.Height + 2)
                 'Volcamos los valores de la posicion en el valor de salida
                 Retorno.Left = PosicionDelCuadro.Left
-                ' The bottom is put 2 px above the working-area height. Example: height 1040 and a
-                ' 300 px box give Top 738. PosicionDelCuadro is ByRef, so the caller's value
-                ' changes too.
+                ' The bottom is put 2 px above the working area's bottom edge. Example: Top 0,
+                ' height 1040 and a 300 px box give Top 738. PosicionDelCuadro is ByRef, so the
+                ' caller's value changes too.
                 Retorno.Top = PosicionDelCuadro.Top
             End If
         Else
             'Reposicionamos el valor en el eje X
-            PosicionDelCuadro.Left = MedidasDeLaPantalla.Width - (DimensionesDelCuadro.Width + 2)
-            If Not (PosicionDelCuadro.Top + DimensionesDelCuadro.Height > MedidasDeLaPantalla.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDeLaPantalla.Height) Then PosicionDelCuadro.Top = MedidasDeLaPantalla.Height - (DimensionesDelCuadro.Height + 2)
+            PosicionDelCuadro.Left = MedidasDeLaPantalla.Left + MedidasDeLaPantalla.Width - (DimensionesDelCuadro.Width + 2)
+            If Not (PosicionDelCuadro.Top >= MedidasDeLaPantalla.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDeLaPantalla.Top + MedidasDeLaPantalla.Height) Then PosicionDelCuadro.Top = MedidasDeLaPantalla.Top + MedidasDeLaPantalla.Height - (DimensionesDelCuadro.Height + 2)
             'Volcamos los valores de la posicion en el valor de salida
             Retorno.Left = PosicionDelCuadro.Left
             ' Left is recalculated here, and Top by the same rule as above. Example: width 1920 and
@@ -225,7 +225,7 @@ Module Pantallas
         ' Coordinates are screen pixels, the same system that GetPosicionCursor returns.
         PuntoAPI.Y = Posicion.Top
         'Actualizamos el objeto PISTOLERO y la asignamos a la variable Api
-        SetCursorPos(PuntoAPI)
+        SetCursorPos(PuntoAPI.X, PuntoAPI.Y)
     End Sub
 
     ''' <summary>
@@ -306,10 +306,10 @@ Module Pantallas
         'Creamos el valor de retorno
         Dim Retorno As PantallasPosicionObjeto
         'Le asignamos sus posiciones
-        Retorno.Left = PrimaryScreen.WorkingArea.Width \ 2
-        ' This halves the working-area size using integer division. Example: 1920 x 1040 gives
-        ' 960, 520, and an odd size rounds down, so 1365 gives 682.
-        Retorno.Top = PrimaryScreen.WorkingArea.Height \ 2
+        Retorno.Left = PrimaryScreen.WorkingArea.Left + PrimaryScreen.WorkingArea.Width \ 2
+        ' The working area's origin plus half its size, using integer division. Example: 1920 x
+        ' 1040 at 0, 0 gives 960, 520, and an odd size rounds down, so 1365 gives 682.
+        Retorno.Top = PrimaryScreen.WorkingArea.Top + PrimaryScreen.WorkingArea.Height \ 2
         'Devolvemos el valor
         Return Retorno
     End Function

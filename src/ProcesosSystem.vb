@@ -154,6 +154,7 @@ Module ProcesosSystem
         ' and if the program can't be started the result is Nothing.
         Dim stringResultado As String = readerProceso.ReadToEnd
         readerProceso.Close()
+        processProgramaTarea.Dispose()
 
         TaskList = stringResultado
 
@@ -174,6 +175,7 @@ Module ProcesosSystem
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
         readerProceso.Close()
+        processProgramaTarea.Dispose()
         'Resultado
         PingToHost = stringResultado
     End Function
@@ -195,6 +197,7 @@ Module ProcesosSystem
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
         readerProceso.Close()
+        processProgramaTarea.Dispose()
         'Resultado
         NetSTAT = stringResultado
         ' The message box is modal, so the function returns only after it is dismissed.
@@ -218,6 +221,7 @@ Module ProcesosSystem
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
         readerProceso.Close()
+        processProgramaTarea.Dispose()
         'Resultado
         TraceDirection = stringResultado
     End Function
@@ -331,7 +335,7 @@ Module ProcesosSystem
 
         GetProcessList.PItem = New ProcessItem(Cero) {}
         Dim ColObjetosWmi As WbemScripting.ISWbemObjectSet
-        Dim ObjetoKwmi As WbemScripting.SWbemObject
+        Dim ObjetoKwmi As Object
         Dim SWbemServices As WbemScripting.ISWbemServices = CType(GetObject(WinCV(StringComputer)), WbemScripting.ISWbemServices)
         ColObjetosWmi = SWbemServices.ExecQuery(SeleccionWin32Process, "WQL", Dieziseis, Nothing)
 

@@ -16,14 +16,4 @@ Namespace WbemScripting
         Inherits ISWbemObjectSet
     End Interface
 
-    Public Interface SWbemObject
-        ReadOnly Property ProcessId As Integer
-        ReadOnly Property Name As String
-        ReadOnly Property ExecutablePath As String
-        ReadOnly Property CreationDate As String
-        ReadOnly Property CommandLine As String
-        ReadOnly Property VirtualSize As Long
-        Function GetOwner(ByRef User As String, ByRef Domain As String) As Integer
-    End Interface
-
 End Namespace

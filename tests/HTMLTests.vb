@@ -10,9 +10,9 @@ Public Class HTMLTests
         Assert.Equal("<body background=""f.png"" style=""background-repeat:repeat-y"">" & N & "y" & N & "</body>", HTMLCode.HTMLBodyCode("y", "f.png", HTMLCode.HTMLBodyRepeatBackground.RepeatVertical))
         Assert.Equal("<body background=""f.png"" style=""background-repeat:repeat"">" & N & "y" & N & "</body>", HTMLCode.HTMLBodyCode("y", "f.png", HTMLCode.HTMLBodyRepeatBackground.Repeat))
         Assert.Equal("<a href=""a.html"" >Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir"))
-        Assert.Equal("<a href=""a.html"" target=""BLANK"">Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir", LinkInNewPage:=True))
+        Assert.Equal("<a href=""a.html"" target=""_blank"">Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir", LinkInNewPage:=True))
         Assert.Equal("<a href=""a.html"" style=""color:red"" >Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir", "color:red"))
-        Assert.Equal("<a href=""a.html"" style=""color:red""  target=""BLANK"">Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir", "color:red", True))
+        Assert.Equal("<a href=""a.html"" style=""color:red""  target=""_blank"">Ir</a>", HTMLCode.HTMLLinkCode("a.html", "Ir", "color:red", True))
         Assert.Equal("<img src=""a.png"" >", HTMLCode.HTMLImageCode("a.png"))
         Assert.Equal("<img src=""a.png"" width=""120px"" >", HTMLCode.HTMLImageCode("a.png", 120))
         Assert.Equal("<img src=""a.png"" height=""80px"" >", HTMLCode.HTMLImageCode("a.png", 0, 80))
@@ -35,7 +35,7 @@ Public Class HTMLTests
         Dim N As String = vbNewLine
         Assert.Equal("<table border=""1"" width=""300px"" > " & N & "<caption align=""top"">Puntos</caption>" & N &
                      N & "<THEAD>" & N & N & "<tr>" & N & "<th align=""left"" valign=""top"" >N</th>" & N & "<th align=""left"" valign=""top"" >P</th>" & N & "</tr>" & N & "</THEAD>" &
-                     N & "<TBODY>" & N & N & "<tr>" & N & "<td align=""center"" valign=""center"" >1</td>" & N & "<td align=""center"" valign=""center"" >2</td>" & N & "</tr>" & N & "</TBODY>" &
+                     N & "<TBODY>" & N & N & "<tr>" & N & "<td align=""center"" valign=""middle"" >1</td>" & N & "<td align=""center"" valign=""middle"" >2</td>" & N & "</tr>" & N & "</TBODY>" &
                      N & "</table>" & N, Tabla)
     End Sub
 
@@ -70,7 +70,7 @@ Public Class HTMLTests
                      "</BODY>" & vbCrLf & "</HTML>", Factura)
 
         Dim N As String = vbNewLine
-        Dim Fila As Func(Of String(), String) = Function(Celdas) N & "<tr>" & N & String.Concat(Celdas.Select(Function(c) "<td align=""center"" valign=""center"" >" & c & "</td>" & N)) & "</tr>"
+        Dim Fila As Func(Of String(), String) = Function(Celdas) N & "<tr>" & N & String.Concat(Celdas.Select(Function(c) "<td align=""center"" valign=""middle"" >" & c & "</td>" & N)) & "</tr>"
         Dim Ruta As String = Path.GetTempFileName()
         Try
             Assert.True(MFS.FileWriteDataSheets(Ruta, Hoja({"Ana", "Luis", "Eva"}, {"10", "20", "30"})))

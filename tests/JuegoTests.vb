@@ -199,8 +199,11 @@ Public Class JuegoTests
         Descenso()
         Assert.Equal(45, Enemigos()(0).y)
         Assert.Equal(115, Enemigos()(32).y)
+        For I As Integer = 22 To 32
+            Enemigos()(I).Estado = "hit"
+        Next
         Dim Fondo As Integer = CType(Campo(Juego, "ZonaJuego"), PictureBox).Height
-        Do While Enemigos()(32).y <= Fondo
+        Do While Enemigos()(21).y <= Fondo
             Descenso()
         Loop
         Assert.Equal("jugando", Estado())

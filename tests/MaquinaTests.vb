@@ -31,8 +31,8 @@ Public Class MaquinaTests
         For Each Lote As String In Nuevos
             File.Delete(Lote)
         Next
-        Assert.Equal(5, Lotes.Length)
-        For Each Orden As String In {"control.exe", "control.exe appwiz.cpl", "rundll32.exe user32.dll,LockWorkStation", "shutdown.exe /l ", "rundll32.exe PowrProf.dll, SetSuspendState"}
+        Assert.Equal(4, Lotes.Length)
+        For Each Orden As String In {"control.exe", "control.exe appwiz.cpl", "rundll32.exe user32.dll,LockWorkStation", "shutdown.exe /l "}
             Assert.Contains("@echo off" & vbNewLine & Orden, Lotes)
         Next
     End Sub

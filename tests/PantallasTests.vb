@@ -16,7 +16,7 @@ Public Class PantallasTests
     <Fact>
     Public Sub LasMedidasSonLasDeLaPantalla()
         Assert.Equal(Medidas(Area.Left, Area.Top, Area.Width, Area.Height), Pantallas.MedidasPantalla())
-        Assert.Equal(Posicion(Area.Width \ 2, Area.Height \ 2), Pantallas.PosicionCentroPantalla())
+        Assert.Equal(Posicion(Area.Left + Area.Width \ 2, Area.Top + Area.Height \ 2), Pantallas.PosicionCentroPantalla())
         Dim Menu As Pantallas.PantallasPosicionMenuInicio = Pantallas.PantallasPosicionMenuInicio.Superior
         Assert.True(Pantallas.PosicionMenuInicio(Menu))
         Assert.Equal(Pantallas.PantallasPosicionMenuInicio.Ninguna, Menu)
@@ -28,15 +28,18 @@ Public Class PantallasTests
         Dim Dentro As Pantallas.PantallasPosicionObjeto = Posicion(100, 100)
         Assert.Equal(Posicion(100, 100), Pantallas.PosicionLibre(Dentro, Cuadro))
 
-        Dim Derecha As Pantallas.PantallasPosicionObjeto = Posicion(Area.Width - 50, 100)
-        Assert.Equal(Posicion(Area.Width - 202, 100), Pantallas.PosicionLibre(Derecha, Cuadro))
-        Assert.Equal(Area.Width - 202, Derecha.Left)
+        Dim Derecha As Pantallas.PantallasPosicionObjeto = Posicion(Area.Right - 50, Area.Top + 100)
+        Assert.Equal(Posicion(Area.Right - 202, Area.Top + 100), Pantallas.PosicionLibre(Derecha, Cuadro))
+        Assert.Equal(Area.Right - 202, Derecha.Left)
 
-        Dim Abajo As Pantallas.PantallasPosicionObjeto = Posicion(100, Area.Height - 10)
-        Assert.Equal(Posicion(100, Area.Height - 102), Pantallas.PosicionLibre(Abajo, Cuadro))
+        Dim Izquierda As Pantallas.PantallasPosicionObjeto = Posicion(Area.Left - 10, Area.Top + 100)
+        Assert.Equal(Posicion(Area.Right - 202, Area.Top + 100), Pantallas.PosicionLibre(Izquierda, Cuadro))
 
-        Dim Esquina As Pantallas.PantallasPosicionObjeto = Posicion(Area.Width - 44, Area.Height - 48)
-        Assert.Equal(Posicion(Area.Width - 202, Area.Height - 102), Pantallas.PosicionLibre(Esquina, Cuadro))
+        Dim Abajo As Pantallas.PantallasPosicionObjeto = Posicion(Area.Left + 100, Area.Bottom - 10)
+        Assert.Equal(Posicion(Area.Left + 100, Area.Bottom - 102), Pantallas.PosicionLibre(Abajo, Cuadro))
+
+        Dim Esquina As Pantallas.PantallasPosicionObjeto = Posicion(Area.Right - 44, Area.Bottom - 48)
+        Assert.Equal(Posicion(Area.Right - 202, Area.Bottom - 102), Pantallas.PosicionLibre(Esquina, Cuadro))
 
         Dim Ancho As Pantallas.PantallasMedidasObjeto = Medidas(0, 0, Area.Width + 1, 100)
         Assert.Equal(Posicion(0, 0), Pantallas.PosicionLibre(Dentro, Ancho))
