@@ -366,8 +366,6 @@ Module MFS
     ''' <returns>Una Cadena Con El Texto Convertido Normal</returns>
     Public Function HexTextToText(ByVal HexStrings As String) As String
 
-        Dim CharResult As String = Nothing
-
         If HexStrings = Nothing Then
             Exit Function
         End If
@@ -376,18 +374,14 @@ Module MFS
 
         Dim HexaString As String
         Dim AuxHex As String = Nothing
-        Dim AuxHexa As String = Nothing
 
         Do While HexStrings <> Nothing
             HexaString = Left(HexStrings, 2)
-            AuxHexa = AuxHex & CharByHex(HexaString)
-            AuxHex = AuxHexa
+            AuxHex = AuxHex & CharByHex(HexaString)
             HexStrings = Mid(HexStrings, 3)
         Loop
 
-        CharResult = AuxHex
-
-        Return CharResult
+        Return AuxHex
 
     End Function
 
@@ -577,9 +571,7 @@ Module MFS
 
             If IncludedWord = False Then
                 PositionWord = PositionWord - Len(WordStrings)
-                Dim Toex As String
-                Toex = Left(TextStrings, PositionWord)
-                Return Toex
+                Return Left(TextStrings, PositionWord)
             Else
                 Return Left(TextStrings, PositionWord)
             End If
@@ -595,9 +587,7 @@ Module MFS
 
             If IncludedWord = False Then
                 PositionWord = PositionWord - Len(WordStrings)
-                Dim Toex As String
-                Toex = StrReverse(Left(TextStrings, PositionWord))
-                Return Toex
+                Return StrReverse(Left(TextStrings, PositionWord))
             Else
                 Return StrReverse(Left(TextStrings, PositionWord))
             End If
@@ -1275,7 +1265,7 @@ Module MFS
         FolderDelete = False
 
         Dim FSO As New Scripting.FileSystemObject
-        DirectCast(FSO, Scripting.IFileSystem3).DeleteFolder(FolderPath, True)
+        FSO.DeleteFolder(FolderPath, True)
 
         If Err.Number <> 0 Then
             Exit Function
@@ -1689,7 +1679,7 @@ Module MFS
         On Error Resume Next
 
         Dim FSO As New Scripting.FileSystemObject
-        DirectCast(FSO, Scripting.IFileSystem3).DeleteFile(FilePath, True)
+        FSO.DeleteFile(FilePath, True)
 
         If Err.Number = Nothing Then
             FileDelete = True

@@ -21,14 +21,8 @@ Namespace Scripting
         TemporaryFolder = 2
     End Enum
 
-    Public Interface IFileSystem3
-        Sub DeleteFile(ByVal FileSpec As String, Optional ByVal Force As Boolean = False)
-        Sub DeleteFolder(ByVal FolderSpec As String, Optional ByVal Force As Boolean = False)
-    End Interface
-
     <ProgId("Scripting.FileSystemObject")>
     Public Class FileSystemObject
-        Implements IFileSystem3
 
         ''' <summary>
         ''' The full path with "/" separators and no trailing separator, but for the root.
@@ -103,11 +97,11 @@ Namespace Scripting
             Return Path.GetExtension(GetFileName(PathSpec)).TrimStart("."c)
         End Function
 
-        Public Sub DeleteFile(ByVal FileSpec As String, Optional ByVal Force As Boolean = False) Implements IFileSystem3.DeleteFile
+        Public Sub DeleteFile(ByVal FileSpec As String, Optional ByVal Force As Boolean = False)
             IO.File.Delete(GetFile(FileSpec).Path)
         End Sub
 
-        Public Sub DeleteFolder(ByVal FolderSpec As String, Optional ByVal Force As Boolean = False) Implements IFileSystem3.DeleteFolder
+        Public Sub DeleteFolder(ByVal FolderSpec As String, Optional ByVal Force As Boolean = False)
             Directory.Delete(GetFolder(FolderSpec).Path, True)
         End Sub
 
