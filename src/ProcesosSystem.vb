@@ -136,7 +136,6 @@ Module ProcesosSystem
 
     Public Function TaskList() As String
 
-        '==========Códigosparaelproyecto==========
         On Error Resume Next
         Dim strProgramaATraer As String = "tasklist"
         Dim objInfo As ProcessStartInfo = New ProcessStartInfo(strProgramaATraer)
@@ -147,7 +146,7 @@ Module ProcesosSystem
         objInfo.CreateNoWindow = True
         objInfo.RedirectStandardOutput = True
 
-        'GestionandoProceso
+        'Gestionando el proceso
         Dim processProgramaTarea As Process = Process.Start(objInfo)
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         ' ReadToEnd blocks until the program closes its output. Only standard output is captured,
@@ -170,7 +169,7 @@ Module ProcesosSystem
         objInfo.ErrorDialog = False
         objInfo.CreateNoWindow = True
         objInfo.RedirectStandardOutput = True
-        'GestionandoProceso
+        'Gestionando el proceso
         Dim processProgramaTarea As Process = Process.Start(objInfo)
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
@@ -192,7 +191,7 @@ Module ProcesosSystem
         objInfo.CreateNoWindow = True
         objInfo.RedirectStandardOutput = True
         '-----------------------------------------
-        'GestionandoProceso
+        'Gestionando el proceso
         Dim processProgramaTarea As Process = Process.Start(objInfo)
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
@@ -216,7 +215,7 @@ Module ProcesosSystem
         objInfo.CreateNoWindow = True
         objInfo.RedirectStandardOutput = True
         '-----------------------------------------
-        'GestionandoProceso
+        'Gestionando el proceso
         Dim processProgramaTarea As Process = Process.Start(objInfo)
         Dim readerProceso As StreamReader = processProgramaTarea.StandardOutput
         Dim stringResultado As String = readerProceso.ReadToEnd
@@ -237,7 +236,7 @@ Module ProcesosSystem
 
         On Error Resume Next
         Dim ColObjetosWmi As WbemScripting.ISWbemObjectSet
-        Dim ObjetoKwmi As Object
+        Dim ObjetoWmi As Object
         Dim SWbemServices As WbemScripting.ISWbemServices = CType(GetObject(WinCV(StringComputer)), WbemScripting.ISWbemServices)
         ' 16 is wbemFlagReturnImmediately: the call returns at once and results arrive while the
         ' set is enumerated.
@@ -250,12 +249,12 @@ Module ProcesosSystem
 
         ContarProcesos = Cero
 
-        For Each ObjetoKwmi In ColObjetosWmi
+        For Each ObjetoWmi In ColObjetosWmi
             ' The owner is reset on each pass for the same reason as in GetProcessListByUser, so
             ' the count here and the list there agree on which processes match.
             Usuario = Nothing
             Dominio = Nothing
-            ResultadoGetOwner = ObjetoKwmi.GetOwner(Usuario, Dominio)
+            ResultadoGetOwner = ObjetoWmi.GetOwner(Usuario, Dominio)
             If LCase(Usuario) = LCase(NombreUsuario) Then ContarProcesos += Uno
         Next
         Return ContarProcesos
@@ -274,7 +273,7 @@ Module ProcesosSystem
 
 
         Dim ColObjetosWmi As WbemScripting.ISWbemObjectSet
-        Dim ObjetoKwmi As Object
+        Dim ObjetoWmi As Object
         Dim SWbemServices As WbemScripting.ISWbemServices = CType(GetObject(WinCV(StringComputer)), WbemScripting.ISWbemServices)
         ColObjetosWmi = SWbemServices.ExecQuery(SeleccionWin32Process, "WQL", Dieziseis, Nothing)
 
@@ -282,29 +281,29 @@ Module ProcesosSystem
         ' different enumerations. With zero matches the ReDim to -1 leaves an empty array.
         ReDim GetProcessListByUser.PItem(GetProcessUserCount(NombreUsuario, StringComputer) - Uno)
         ContadorDeProcesos = Cero
-        For Each ObjetoKwmi In ColObjetosWmi
+        For Each ObjetoWmi In ColObjetosWmi
             ' The owner is cleared on each pass so that a failed GetOwner does not keep the
             ' previous process's user.
             NomUsuario = Nothing
             DomUsuario = Nothing
-            ResultadoGetOwner = ObjetoKwmi.GetOwner(NomUsuario, DomUsuario)
+            ResultadoGetOwner = ObjetoWmi.GetOwner(NomUsuario, DomUsuario)
             ' The match ignores case and domain. An empty NombreUsuario also matches processes
             ' whose owner could not be read.
             If LCase(NomUsuario) = LCase(NombreUsuario) Then
                 FechaCreacion = Nada
                 With GetProcessListByUser.PItem(ContadorDeProcesos)
-                    .PID = ObjetoKwmi.ProcessId
-                    .PHandle = ObjetoKwmi.ProcessId
-                    .PName = ObjetoKwmi.Name
-                    .PPath = ObjetoKwmi.ExecutablePath
+                    .PID = ObjetoWmi.ProcessId
+                    .PHandle = ObjetoWmi.ProcessId
+                    .PName = ObjetoWmi.Name
+                    .PPath = ObjetoWmi.ExecutablePath
                     ' FileLen fails when the process has no readable path. The error is skipped
                     ' and PRealSize stays 0.
                     .PRealSize = FileLen(.PPath)
-                    FechaCreacion = ObjetoKwmi.CreationDate
+                    FechaCreacion = ObjetoWmi.CreationDate
                     .PCreationDate = ObtainDateOrTime(True, FechaCreacion)
                     .PCreationTime = ObtainDateOrTime(False, FechaCreacion)
-                    .PCommandLine = ObjetoKwmi.CommandLine
-                    .PVirtualSize = ObjetoKwmi.VirtualSize
+                    .PCommandLine = ObjetoWmi.CommandLine
+                    .PVirtualSize = ObjetoWmi.VirtualSize
                     .PNameUser = NomUsuario
                     .PNameDomain = DomUsuario
                 End With
@@ -335,7 +334,7 @@ Module ProcesosSystem
 
         GetProcessList.PItem = New ProcessItem(Cero) {}
         Dim ColObjetosWmi As WbemScripting.ISWbemObjectSet
-        Dim ObjetoKwmi As Object
+        Dim ObjetoWmi As Object
         Dim SWbemServices As WbemScripting.ISWbemServices = CType(GetObject(WinCV(StringComputer)), WbemScripting.ISWbemServices)
         ColObjetosWmi = SWbemServices.ExecQuery(SeleccionWin32Process, "WQL", Dieziseis, Nothing)
 
@@ -346,22 +345,22 @@ Module ProcesosSystem
 
         Dim FechaCreacion As String
 
-        For Each ObjetoKwmi In ColObjetosWmi
+        For Each ObjetoWmi In ColObjetosWmi
 
             FechaCreacion = Nada
 
-            GetProcessList.PItem(ContadorDeProcesos).PID = ObjetoKwmi.ProcessId
-            GetProcessList.PItem(ContadorDeProcesos).PHandle = ObjetoKwmi.ProcessId
-            GetProcessList.PItem(ContadorDeProcesos).PName = ObjetoKwmi.Name
-            GetProcessList.PItem(ContadorDeProcesos).PPath = ObjetoKwmi.ExecutablePath
+            GetProcessList.PItem(ContadorDeProcesos).PID = ObjetoWmi.ProcessId
+            GetProcessList.PItem(ContadorDeProcesos).PHandle = ObjetoWmi.ProcessId
+            GetProcessList.PItem(ContadorDeProcesos).PName = ObjetoWmi.Name
+            GetProcessList.PItem(ContadorDeProcesos).PPath = ObjetoWmi.ExecutablePath
             GetProcessList.PItem(ContadorDeProcesos).PRealSize = FileLen(GetProcessList.PItem(ContadorDeProcesos).PPath)
-            FechaCreacion = ObjetoKwmi.CreationDate
+            FechaCreacion = ObjetoWmi.CreationDate
             GetProcessList.PItem(ContadorDeProcesos).PCreationDate = ObtainDateOrTime(True, FechaCreacion)
             GetProcessList.PItem(ContadorDeProcesos).PCreationTime = ObtainDateOrTime(False, FechaCreacion)
-            GetProcessList.PItem(ContadorDeProcesos).PCommandLine = ObjetoKwmi.CommandLine
-            GetProcessList.PItem(ContadorDeProcesos).PVirtualSize = ObjetoKwmi.VirtualSize
+            GetProcessList.PItem(ContadorDeProcesos).PCommandLine = ObjetoWmi.CommandLine
+            GetProcessList.PItem(ContadorDeProcesos).PVirtualSize = ObjetoWmi.VirtualSize
             ' GetOwner writes straight into the item's fields. When it fails they stay Nothing.
-            ResultadoGetOwner = ObjetoKwmi.GetOwner(GetProcessList.PItem(ContadorDeProcesos).PNameUser, GetProcessList.PItem(ContadorDeProcesos).PNameDomain)
+            ResultadoGetOwner = ObjetoWmi.GetOwner(GetProcessList.PItem(ContadorDeProcesos).PNameUser, GetProcessList.PItem(ContadorDeProcesos).PNameDomain)
             ContadorDeProcesos += Uno
 
         Next
@@ -373,7 +372,7 @@ Module ProcesosSystem
 
         On Error Resume Next
         Dim ColObjetosWmi As WbemScripting.ISWbemObjectSet
-        Dim ObjetoKwmi As Object
+        Dim ObjetoWmi As Object
         Dim SWbemServices As WbemScripting.ISWbemServices = CType(GetObject(WinCV(StringComputer)), WbemScripting.ISWbemServices)
         ColObjetosWmi = SWbemServices.ExecQuery(SeleccionWin32Process, "WQL", Dieziseis, Nothing)
 
@@ -382,22 +381,22 @@ Module ProcesosSystem
         Dim FechaCreacion As String
         Dim ResultadoGetOwner As Integer
 
-        For Each ObjetoKwmi In ColObjetosWmi
+        For Each ObjetoWmi In ColObjetosWmi
             ' Only the first process with this ID is read. If none matches, the returned item
             ' keeps its default values.
-            If PrcId = ObjetoKwmi.ProcessId Then
+            If PrcId = ObjetoWmi.ProcessId Then
                 FechaCreacion = Nada
-                GetProcessItem.PID = ObjetoKwmi.ProcessId
-                GetProcessItem.PHandle = ObjetoKwmi.ProcessId
-                GetProcessItem.PName = ObjetoKwmi.Name
-                GetProcessItem.PPath = ObjetoKwmi.ExecutablePath
+                GetProcessItem.PID = ObjetoWmi.ProcessId
+                GetProcessItem.PHandle = ObjetoWmi.ProcessId
+                GetProcessItem.PName = ObjetoWmi.Name
+                GetProcessItem.PPath = ObjetoWmi.ExecutablePath
                 GetProcessItem.PRealSize = FileLen(GetProcessItem.PPath)
-                FechaCreacion = ObjetoKwmi.CreationDate
+                FechaCreacion = ObjetoWmi.CreationDate
                 GetProcessItem.PCreationDate = ObtainDateOrTime(True, FechaCreacion)
                 GetProcessItem.PCreationTime = ObtainDateOrTime(False, FechaCreacion)
-                GetProcessItem.PCommandLine = ObjetoKwmi.CommandLine
-                GetProcessItem.PVirtualSize = ObjetoKwmi.VirtualSize
-                ResultadoGetOwner = ObjetoKwmi.GetOwner(Usuario, Dominio)
+                GetProcessItem.PCommandLine = ObjetoWmi.CommandLine
+                GetProcessItem.PVirtualSize = ObjetoWmi.VirtualSize
+                ResultadoGetOwner = ObjetoWmi.GetOwner(Usuario, Dominio)
                 GetProcessItem.PNameUser = Usuario
                 GetProcessItem.PNameDomain = Dominio
 
@@ -450,18 +449,18 @@ Module ProcesosSystem
         'Obtener la fecha o la hora de la cadena de caracteres OriginalDateCreation.
         'DateTrueTimeFalse=False luego obtener la hora.
         'DateTrueTimeFalse=True luego obtener la fecha.
-        'Extrucioncadenadetimestamp
-        Dim dd As String
-        Dim mm As String
+        'Extracción de la cadena de timestamp
         Dim yyyy As String
+        Dim mm As String
+        Dim dd As String
         Dim tt As String
         Dim mt As String
         Dim RightStringT As String = OriginalDateCreation
 
-        ' The value is a WMI CIM_DATETIME string. dd takes chars 1-4 (year), mm chars 5-6 (month),
-        ' yyyy chars 7-8 (day), tt chars 9-10 (hour) and mt chars 11-12 (minute), so the date
-        ' comes out as day/month/year and the time as hour:minute.
-        dd = Left(RightStringT, Cuatro)
+        ' The value is a WMI CIM_DATETIME string. yyyy takes chars 1-4 (year), mm chars 5-6
+        ' (month), dd chars 7-8 (day), tt chars 9-10 (hour) and mt chars 11-12 (minute), so the
+        ' date comes out as day/month/year and the time as hour:minute.
+        yyyy = Left(RightStringT, Cuatro)
         ' Each Right() call keeps the string from a fixed offset of the original length (4, 6, 8,
         ' 10), so the next Left() always reads the following two characters.
         Dim IniciaCaracterDeca As Long = Len(OriginalDateCreation) - Cuatro
@@ -469,7 +468,7 @@ Module ProcesosSystem
         mm = Left(RightStringT, Dos)
         IniciaCaracterDeca = Len(OriginalDateCreation) - Seis
         RightStringT = Right(RightStringT, IniciaCaracterDeca)
-        yyyy = Left(RightStringT, Dos)
+        dd = Left(RightStringT, Dos)
         IniciaCaracterDeca = Len(OriginalDateCreation) - Ocho
         RightStringT = Right(RightStringT, IniciaCaracterDeca)
         tt = Left(RightStringT, Dos)
@@ -477,9 +476,9 @@ Module ProcesosSystem
         RightStringT = Right(RightStringT, IniciaCaracterDeca)
         mt = Left(RightStringT, Dos)
         If DateTrueTimeFalse = True Then
-            ObtainDateOrTime = yyyy & Barra _
+            ObtainDateOrTime = dd & Barra _
                                & mm & Barra _
-                               & dd
+                               & yyyy
         Else
             ObtainDateOrTime = tt & DosPuntos _
                             & mt
