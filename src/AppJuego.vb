@@ -560,7 +560,7 @@ Public Class AppJuego
         End If
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub AppJuego_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Nave.x = 365
         Nave.y = 525
         Nave.Alto = 75

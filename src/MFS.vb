@@ -2022,7 +2022,7 @@ Module MFS
         FileWriteDataSheets3 = False
 
         Dim numFile As Integer = FreeFile()
-        Dim StrDeta As String
+        Dim StrData As String
         Dim ColumnsCount, ItemsCount As Long
         Dim ItemLen As Integer
         Dim X, Y As Long
@@ -2048,13 +2048,13 @@ Module MFS
             For Y = LBound(DataSheets.Column(X).Item) To _
             UBound(DataSheets.Column(X).Item)
 
-                StrDeta = Nothing
-                StrDeta = DataSheets.Column(X).Item(Y)
+                StrData = Nothing
+                StrData = DataSheets.Column(X).Item(Y)
 
-                ItemLen = Len(StrDeta)
+                ItemLen = Len(StrData)
                 FilePut(numFile, ItemLen)
 
-                If StrDeta <> Nothing Then FilePut(numFile, StrDeta, -1, False)
+                If StrData <> Nothing Then FilePut(numFile, StrData, -1, False)
 
             Next
         Next
@@ -2080,7 +2080,7 @@ Module MFS
         FileWriteDataSheets = False
 
         Dim numFile As Integer = FreeFile()
-        Dim StrDeta As String
+        Dim StrData As String
         Dim ColumnsCount, ItemsCount, ItemLen As Integer
         Dim X, Y As Integer
 
@@ -2105,13 +2105,13 @@ Module MFS
             For Y = LBound(DataSheets.Column(X).Item) To _
             UBound(DataSheets.Column(X).Item)
 
-                StrDeta = Nothing
-                StrDeta = DataSheets.Column(X).Item(Y)
+                StrData = Nothing
+                StrData = DataSheets.Column(X).Item(Y)
 
-                ItemLen = Len(StrDeta)
+                ItemLen = Len(StrData)
                 FilePut(numFile, ItemLen)
 
-                If StrDeta <> Nothing Then FilePut(numFile, StrDeta, -1, False)
+                If StrData <> Nothing Then FilePut(numFile, StrData, -1, False)
 
             Next
         Next
@@ -2912,7 +2912,7 @@ Module MFS
         Err.Clear()
 
         Dim numFile As Integer = FreeFile()
-        Dim StrDeta As String
+        Dim StrData As String
         Dim ColumnsCount, ItemsCount, ItemLen As Long
         Dim X, Y As Long
 
@@ -2948,10 +2948,10 @@ Module MFS
             For Y = LBound(DataSheets.Column(X).Item) To _
             UBound(DataSheets.Column(X).Item)
 
-                StrDeta = DataSheets.Column(X).Item(Y)
-                ItemLen = Len(StrDeta)
+                StrData = DataSheets.Column(X).Item(Y)
+                ItemLen = Len(StrData)
                 FilePut(numFile, ItemLen)
-                If StrDeta <> Nothing Then FilePut(numFile, StrDeta, -1, False)
+                If StrData <> Nothing Then FilePut(numFile, StrData, -1, False)
 
             Next
 

@@ -107,11 +107,11 @@ Module Sounds
         On Error Resume Next
         ' Static keeps the variable between calls, but it is reset to Nothing at the end. A new
         ' WScript.Shell is created on every read.
-        Static Still As Object
-        Still = CreateObject("WScript.Shell")
+        Static ShellObjet As Object
+        ShellObjet = CreateObject("WScript.Shell")
         ' RegRead takes a full path such as HKCU\Software\Key\Value, and a trailing backslash
         ' reads the key's default value. On any failure the function returns Nothing.
-        RegistryRead = Still.RegRead(KeyRegPath)
-        Still = Nothing
+        RegistryRead = ShellObjet.RegRead(KeyRegPath)
+        ShellObjet = Nothing
     End Function
 End Module
