@@ -644,22 +644,19 @@ Module MFS
         Select Case TypeDirectory
 
             Case MFSSpecialDirectory.WindowsDirectory
-                ResDir = objfso.GetSpecialFolder(0).Path
+                ResDir = objfso.GetSpecialFolder(Scripting.SpecialFolderConst.WindowsFolder).Path
 
             Case MFSSpecialDirectory.System32Directory
-                ResDir = objfso.GetSpecialFolder(1).Path
+                ResDir = objfso.GetSpecialFolder(Scripting.SpecialFolderConst.SystemFolder).Path
 
             Case MFSSpecialDirectory.UserTemp
-                ResDir = objfso.GetSpecialFolder(2).Path
+                ResDir = objfso.GetSpecialFolder(Scripting.SpecialFolderConst.TemporaryFolder).Path
 
             Case MFSSpecialDirectory.RootDrivePath
-                ResDir = Left(objfso.GetSpecialFolder(0).Path, 3)
+                ResDir = Left(objfso.GetSpecialFolder(Scripting.SpecialFolderConst.WindowsFolder).Path, 3)
 
             Case MFSSpecialDirectory.ProgramFiles
-
-                Dim Ruta As String = Environment.GetEnvironmentVariable("ProgramFiles")
-                ResDir = Ruta
-                Exit Select
+                ResDir = Environment.GetEnvironmentVariable("ProgramFiles")
 
             Case MFSSpecialDirectory.UserRecent
                 ResDir = Regedit.ReadKey("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders\Recent")
